@@ -36,7 +36,7 @@ Partial Public Class Main
 
         AppGlobals.Menubar.SetSetupsAvailable(False)
 
-        Icon = My.Resources.FGA
+        Icon = Properties.Resources.FGA
     End Sub
 
     ' Overrides method in base class so derived classes can control what the homepage is
@@ -49,7 +49,7 @@ Partial Public Class Main
 
         ' Set again after MyBase.OnLoad, so this icon is the one in effect once the base load has
         ' run.
-        Icon = My.Resources.FGA
+        Icon = Properties.Resources.FGA
     End Sub
 
 

@@ -50,8 +50,8 @@ Public Class confSprintProSplash
 
     Public Overrides Sub LoadConfig(dev As Renriren.Device.Device)
 
-        ' Values come from the current Device's configuration. The dev argument is not read.
-        Dim data As SprintProConfigurationData = SproDevice.SproConfiguration
+        ' Values come from the given device's configuration.
+        Dim data As SprintProConfigurationData = CType(dev, SprintProDevice).SproConfiguration
 
         'Initialise the Header Information
         txtLineOne.Text = data.HeaderOne

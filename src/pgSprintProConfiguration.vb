@@ -14,9 +14,9 @@ Partial Public Class pgSprintProConfiguration
         dev = Device
         General.SectionID = Sprint.ConfigurationData.SectionID.General
         Splash.SectionID = Sprint.ConfigurationData.SectionID.SplashScreen
-        Fuels.SectionID = Sprint.ConfigurationData.SectionID.Fuels
-        ' Fuels is shown only for a physical SPROPRO unit or under a SproPro license.
-        Fuels.Visible = (Device.Type = DeviceType.SPROPRO AndAlso Not Device.IsVirtual) OrElse AppLicenseManager.Type = LicenseManager.LicenseType.SproPro
+        Fuels.SectionID = Sprint.ConfigurationData.SectionID.FuelsPage
+        ' Fuels is shown only for a physical Sprint Pro unit or under a SproPro license.
+        Fuels.Visible = (Device.Type = DeviceType.SprintPro AndAlso Not Device.IsVirtual) OrElse AppLicenseManager.Type = LicenseManager.LicenseType.SproPro
 
         'Init in another thread 
         If Not bgwInit.IsBusy Then bgwInit.RunWorkerAsync()
@@ -30,7 +30,7 @@ Partial Public Class pgSprintProConfiguration
     Private Sub bgwInit_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
         If Device.IsVirtual Then
             e.Result = Device.Configuration.ReadFromDatabase
-        ElseIf Device.Type = DeviceType.SPROPRO Then
+        ElseIf Device.Type = DeviceType.SprintPro Then
             e.Result = dev.SproConfiguration.ReadFromDevice
         Else
             e.Result = Device.Configuration.ReadFromDevice

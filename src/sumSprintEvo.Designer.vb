@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class sumSprintEvo
-    Inherits Crowcon.Controls.Page
+    Inherits Renriren.Controls.Page
 
     'Page overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -17,29 +17,29 @@ Partial Class sumSprintEvo
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend tlpValues As Crowcon.Controls.TableLayoutPanel
+    Friend tlpValues As Renriren.Controls.TableLayoutPanel
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.tlpInfo = New Crowcon.Controls.TableLayoutPanel()
-        Me.imgSprint = New Crowcon.Controls.PictureBox()
-        Me.tlpValues = New Crowcon.Controls.TableLayoutPanel()
-        Me.lblSensorThree = New Crowcon.Controls.Label()
-        Me.lblType = New Crowcon.Controls.Label()
-        Me.lblSerial = New Crowcon.Controls.Label()
-        Me.lblVersion = New Crowcon.Controls.Label()
-        Me.lblCalDue = New Crowcon.Controls.Label()
-        Me.lblSensorOne = New Crowcon.Controls.Label()
-        Me.lblSensorTwo = New Crowcon.Controls.Label()
-        Me.lblSerialValue = New Crowcon.Controls.Label()
-        Me.lblVersionValue = New Crowcon.Controls.Label()
-        Me.lblCalDueValue = New Crowcon.Controls.Label()
-        Me.lblSensorOneValue = New Crowcon.Controls.Label()
-        Me.lblSensorTwoValue = New Crowcon.Controls.Label()
-        Me.lblSensorThreeValue = New Crowcon.Controls.Label()
+        Me.tlpInfo = New Renriren.Controls.TableLayoutPanel()
+        Me.imgSprint = New Renriren.Controls.PictureBox()
+        Me.tlpValues = New Renriren.Controls.TableLayoutPanel()
+        Me.lblSensorThree = New Renriren.Controls.Label()
+        Me.lblType = New Renriren.Controls.Label()
+        Me.lblSerial = New Renriren.Controls.Label()
+        Me.lblVersion = New Renriren.Controls.Label()
+        Me.lblCalDue = New Renriren.Controls.Label()
+        Me.lblSensorOne = New Renriren.Controls.Label()
+        Me.lblSensorTwo = New Renriren.Controls.Label()
+        Me.lblSerialValue = New Renriren.Controls.Label()
+        Me.lblVersionValue = New Renriren.Controls.Label()
+        Me.lblCalDueValue = New Renriren.Controls.Label()
+        Me.lblSensorOneValue = New Renriren.Controls.Label()
+        Me.lblSensorTwoValue = New Renriren.Controls.Label()
+        Me.lblSensorThreeValue = New Renriren.Controls.Label()
         Me.tlpInfo.SuspendLayout()
         CType(Me.imgSprint, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tlpValues.SuspendLayout()
@@ -112,8 +112,8 @@ Partial Class sumSprintEvo
         Me.lblSensorThree.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorThree.AutoSize = True
         Me.lblSensorThree.Identifier = "Sensor"
-        Me.lblSensorThree.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorThree.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorThree.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThree.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorThree.Location = New System.Drawing.Point(25, 135)
         Me.lblSensorThree.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThree.Name = "lblSensorThree"
@@ -131,8 +131,8 @@ Partial Class sumSprintEvo
         Me.tlpValues.SetColumnSpan(Me.lblType, 2)
         Me.lblType.Font = New System.Drawing.Font("Segoe UI", 16.0!, System.Drawing.FontStyle.Bold)
         Me.lblType.Identifier = Nothing
-        Me.lblType.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblType.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblType.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblType.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblType.Location = New System.Drawing.Point(27, 0)
         Me.lblType.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblType.Name = "lblType"
@@ -148,8 +148,8 @@ Partial Class sumSprintEvo
         Me.lblSerial.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSerial.AutoSize = True
         Me.lblSerial.Identifier = "Serial"
-        Me.lblSerial.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSerial.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSerial.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerial.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSerial.Location = New System.Drawing.Point(27, 30)
         Me.lblSerial.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerial.Name = "lblSerial"
@@ -165,8 +165,8 @@ Partial Class sumSprintEvo
         Me.lblVersion.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblVersion.AutoSize = True
         Me.lblVersion.Identifier = "Version"
-        Me.lblVersion.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblVersion.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblVersion.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersion.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblVersion.Location = New System.Drawing.Point(4, 51)
         Me.lblVersion.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersion.Name = "lblVersion"
@@ -182,8 +182,8 @@ Partial Class sumSprintEvo
         Me.lblCalDue.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblCalDue.AutoSize = True
         Me.lblCalDue.Identifier = "CalibrationDue"
-        Me.lblCalDue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblCalDue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblCalDue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblCalDue.Location = New System.Drawing.Point(8, 72)
         Me.lblCalDue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDue.Name = "lblCalDue"
@@ -199,8 +199,8 @@ Partial Class sumSprintEvo
         Me.lblSensorOne.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorOne.AutoSize = True
         Me.lblSensorOne.Identifier = "Sensor"
-        Me.lblSensorOne.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorOne.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorOne.Location = New System.Drawing.Point(35, 93)
         Me.lblSensorOne.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOne.Name = "lblSensorOne"
@@ -216,8 +216,8 @@ Partial Class sumSprintEvo
         Me.lblSensorTwo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorTwo.AutoSize = True
         Me.lblSensorTwo.Identifier = "Sensor"
-        Me.lblSensorTwo.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorTwo.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorTwo.Location = New System.Drawing.Point(35, 114)
         Me.lblSensorTwo.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwo.Name = "lblSensorTwo"
@@ -232,8 +232,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSerialValue.AutoSize = True
         Me.lblSerialValue.Identifier = ""
-        Me.lblSerialValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSerialValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSerialValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerialValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSerialValue.Location = New System.Drawing.Point(140, 30)
         Me.lblSerialValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerialValue.Name = "lblSerialValue"
@@ -248,8 +248,8 @@ Partial Class sumSprintEvo
         '
         Me.lblVersionValue.AutoSize = True
         Me.lblVersionValue.Identifier = ""
-        Me.lblVersionValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblVersionValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblVersionValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersionValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblVersionValue.Location = New System.Drawing.Point(140, 51)
         Me.lblVersionValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersionValue.Name = "lblVersionValue"
@@ -264,8 +264,8 @@ Partial Class sumSprintEvo
         '
         Me.lblCalDueValue.AutoSize = True
         Me.lblCalDueValue.Identifier = ""
-        Me.lblCalDueValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblCalDueValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblCalDueValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDueValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblCalDueValue.Location = New System.Drawing.Point(140, 72)
         Me.lblCalDueValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDueValue.Name = "lblCalDueValue"
@@ -280,8 +280,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorOneValue.AutoSize = True
         Me.lblSensorOneValue.Identifier = ""
-        Me.lblSensorOneValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorOneValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorOneValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOneValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorOneValue.Location = New System.Drawing.Point(140, 93)
         Me.lblSensorOneValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOneValue.Name = "lblSensorOneValue"
@@ -296,8 +296,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorTwoValue.AutoSize = True
         Me.lblSensorTwoValue.Identifier = ""
-        Me.lblSensorTwoValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorTwoValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorTwoValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwoValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorTwoValue.Location = New System.Drawing.Point(140, 114)
         Me.lblSensorTwoValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwoValue.Name = "lblSensorTwoValue"
@@ -312,8 +312,8 @@ Partial Class sumSprintEvo
         '
         Me.lblSensorThreeValue.AutoSize = True
         Me.lblSensorThreeValue.Identifier = ""
-        Me.lblSensorThreeValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorThreeValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorThreeValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThreeValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorThreeValue.Location = New System.Drawing.Point(140, 135)
         Me.lblSensorThreeValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThreeValue.Name = "lblSensorThreeValue"
@@ -340,19 +340,19 @@ Partial Class sumSprintEvo
         Me.ResumeLayout(False)
 
     End Sub
-    Friend tlpInfo As Crowcon.Controls.TableLayoutPanel
-    Friend lblSensorThree As Crowcon.Controls.Label
-    Friend lblType As Crowcon.Controls.Label
-    Friend lblSerial As Crowcon.Controls.Label
-    Friend lblVersion As Crowcon.Controls.Label
-    Friend lblCalDue As Crowcon.Controls.Label
-    Friend lblSensorOne As Crowcon.Controls.Label
-    Friend lblSensorTwo As Crowcon.Controls.Label
-    Friend lblSerialValue As Crowcon.Controls.Label
-    Friend lblVersionValue As Crowcon.Controls.Label
-    Friend lblCalDueValue As Crowcon.Controls.Label
-    Friend lblSensorOneValue As Crowcon.Controls.Label
-    Friend lblSensorTwoValue As Crowcon.Controls.Label
-    Friend lblSensorThreeValue As Crowcon.Controls.Label
-    Friend imgSprint As Crowcon.Controls.PictureBox
+    Friend tlpInfo As Renriren.Controls.TableLayoutPanel
+    Friend lblSensorThree As Renriren.Controls.Label
+    Friend lblType As Renriren.Controls.Label
+    Friend lblSerial As Renriren.Controls.Label
+    Friend lblVersion As Renriren.Controls.Label
+    Friend lblCalDue As Renriren.Controls.Label
+    Friend lblSensorOne As Renriren.Controls.Label
+    Friend lblSensorTwo As Renriren.Controls.Label
+    Friend lblSerialValue As Renriren.Controls.Label
+    Friend lblVersionValue As Renriren.Controls.Label
+    Friend lblCalDueValue As Renriren.Controls.Label
+    Friend lblSensorOneValue As Renriren.Controls.Label
+    Friend lblSensorTwoValue As Renriren.Controls.Label
+    Friend lblSensorThreeValue As Renriren.Controls.Label
+    Friend imgSprint As Renriren.Controls.PictureBox
 End Class

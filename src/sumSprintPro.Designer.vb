@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class sumSprintPro
-    Inherits Crowcon.Controls.Page
+    Inherits Renriren.Controls.Page
 
     'Page overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -22,24 +22,24 @@ Partial Class sumSprintPro
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.tlpInfo = New Crowcon.Controls.TableLayoutPanel()
-        Me.imgSprint = New Crowcon.Controls.PictureBox()
-        Me.tlpValues = New Crowcon.Controls.TableLayoutPanel()
-        Me.lblSensorThree = New Crowcon.Controls.Label()
-        Me.lblSensorFour = New Crowcon.Controls.Label()
-        Me.lblType = New Crowcon.Controls.Label()
-        Me.lblSerial = New Crowcon.Controls.Label()
-        Me.lblVersion = New Crowcon.Controls.Label()
-        Me.lblCalDue = New Crowcon.Controls.Label()
-        Me.lblSensorOne = New Crowcon.Controls.Label()
-        Me.lblSensorTwo = New Crowcon.Controls.Label()
-        Me.lblSerialValue = New Crowcon.Controls.Label()
-        Me.lblVersionValue = New Crowcon.Controls.Label()
-        Me.lblCalDueValue = New Crowcon.Controls.Label()
-        Me.lblSensorOneValue = New Crowcon.Controls.Label()
-        Me.lblSensorTwoValue = New Crowcon.Controls.Label()
-        Me.lblSensorThreeValue = New Crowcon.Controls.Label()
-        Me.lblSensorFourValue = New Crowcon.Controls.Label()
+        Me.tlpInfo = New Renriren.Controls.TableLayoutPanel()
+        Me.imgSprint = New Renriren.Controls.PictureBox()
+        Me.tlpValues = New Renriren.Controls.TableLayoutPanel()
+        Me.lblSensorThree = New Renriren.Controls.Label()
+        Me.lblSensorFour = New Renriren.Controls.Label()
+        Me.lblType = New Renriren.Controls.Label()
+        Me.lblSerial = New Renriren.Controls.Label()
+        Me.lblVersion = New Renriren.Controls.Label()
+        Me.lblCalDue = New Renriren.Controls.Label()
+        Me.lblSensorOne = New Renriren.Controls.Label()
+        Me.lblSensorTwo = New Renriren.Controls.Label()
+        Me.lblSerialValue = New Renriren.Controls.Label()
+        Me.lblVersionValue = New Renriren.Controls.Label()
+        Me.lblCalDueValue = New Renriren.Controls.Label()
+        Me.lblSensorOneValue = New Renriren.Controls.Label()
+        Me.lblSensorTwoValue = New Renriren.Controls.Label()
+        Me.lblSensorThreeValue = New Renriren.Controls.Label()
+        Me.lblSensorFourValue = New Renriren.Controls.Label()
         Me.tlpInfo.SuspendLayout()
         CType(Me.imgSprint, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tlpValues.SuspendLayout()
@@ -115,8 +115,8 @@ Partial Class sumSprintPro
         Me.lblSensorThree.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorThree.AutoSize = True
         Me.lblSensorThree.Identifier = "Sensor"
-        Me.lblSensorThree.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorThree.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorThree.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThree.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorThree.Location = New System.Drawing.Point(36, 205)
         Me.lblSensorThree.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThree.Name = "lblSensorThree"
@@ -132,8 +132,8 @@ Partial Class sumSprintPro
         Me.lblSensorFour.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorFour.AutoSize = True
         Me.lblSensorFour.Identifier = "Sensor"
-        Me.lblSensorFour.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorFour.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorFour.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorFour.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorFour.Location = New System.Drawing.Point(36, 205)
         Me.lblSensorFour.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorFour.Name = "lblSensorThree"
@@ -151,8 +151,8 @@ Partial Class sumSprintPro
         Me.tlpValues.SetColumnSpan(Me.lblType, 2)
         Me.lblType.Font = New System.Drawing.Font("Segoe UI", 16.0!, System.Drawing.FontStyle.Bold)
         Me.lblType.Identifier = Nothing
-        Me.lblType.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblType.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblType.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblType.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblType.Location = New System.Drawing.Point(41, 0)
         Me.lblType.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblType.Name = "lblType"
@@ -168,8 +168,8 @@ Partial Class sumSprintPro
         Me.lblSerial.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSerial.AutoSize = True
         Me.lblSerial.Identifier = "Serial"
-        Me.lblSerial.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSerial.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSerial.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerial.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSerial.Location = New System.Drawing.Point(39, 45)
         Me.lblSerial.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerial.Name = "lblSerial"
@@ -185,8 +185,8 @@ Partial Class sumSprintPro
         Me.lblVersion.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblVersion.AutoSize = True
         Me.lblVersion.Identifier = "Version"
-        Me.lblVersion.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblVersion.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblVersion.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersion.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblVersion.Location = New System.Drawing.Point(4, 77)
         Me.lblVersion.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersion.Name = "lblVersion"
@@ -202,8 +202,8 @@ Partial Class sumSprintPro
         Me.lblCalDue.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblCalDue.AutoSize = True
         Me.lblCalDue.Identifier = "CalibrationDue"
-        Me.lblCalDue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblCalDue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblCalDue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblCalDue.Location = New System.Drawing.Point(10, 109)
         Me.lblCalDue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDue.Name = "lblCalDue"
@@ -219,8 +219,8 @@ Partial Class sumSprintPro
         Me.lblSensorOne.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorOne.AutoSize = True
         Me.lblSensorOne.Identifier = "Sensor"
-        Me.lblSensorOne.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorOne.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorOne.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOne.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorOne.Location = New System.Drawing.Point(52, 141)
         Me.lblSensorOne.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOne.Name = "lblSensorOne"
@@ -236,8 +236,8 @@ Partial Class sumSprintPro
         Me.lblSensorTwo.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lblSensorTwo.AutoSize = True
         Me.lblSensorTwo.Identifier = "Sensor"
-        Me.lblSensorTwo.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorTwo.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorTwo.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwo.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorTwo.Location = New System.Drawing.Point(54, 173)
         Me.lblSensorTwo.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwo.Name = "lblSensorTwo"
@@ -252,8 +252,8 @@ Partial Class sumSprintPro
         '
         Me.lblSerialValue.AutoSize = True
         Me.lblSerialValue.Identifier = ""
-        Me.lblSerialValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSerialValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSerialValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSerialValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSerialValue.Location = New System.Drawing.Point(206, 45)
         Me.lblSerialValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSerialValue.Name = "lblSerialValue"
@@ -268,8 +268,8 @@ Partial Class sumSprintPro
         '
         Me.lblVersionValue.AutoSize = True
         Me.lblVersionValue.Identifier = ""
-        Me.lblVersionValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblVersionValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblVersionValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblVersionValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblVersionValue.Location = New System.Drawing.Point(206, 77)
         Me.lblVersionValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblVersionValue.Name = "lblVersionValue"
@@ -284,8 +284,8 @@ Partial Class sumSprintPro
         '
         Me.lblCalDueValue.AutoSize = True
         Me.lblCalDueValue.Identifier = ""
-        Me.lblCalDueValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblCalDueValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblCalDueValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblCalDueValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblCalDueValue.Location = New System.Drawing.Point(206, 109)
         Me.lblCalDueValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblCalDueValue.Name = "lblCalDueValue"
@@ -300,8 +300,8 @@ Partial Class sumSprintPro
         '
         Me.lblSensorOneValue.AutoSize = True
         Me.lblSensorOneValue.Identifier = ""
-        Me.lblSensorOneValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorOneValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorOneValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorOneValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorOneValue.Location = New System.Drawing.Point(206, 141)
         Me.lblSensorOneValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorOneValue.Name = "lblSensorOneValue"
@@ -316,8 +316,8 @@ Partial Class sumSprintPro
         '
         Me.lblSensorTwoValue.AutoSize = True
         Me.lblSensorTwoValue.Identifier = ""
-        Me.lblSensorTwoValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorTwoValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorTwoValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorTwoValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorTwoValue.Location = New System.Drawing.Point(206, 173)
         Me.lblSensorTwoValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorTwoValue.Name = "lblSensorTwoValue"
@@ -332,8 +332,8 @@ Partial Class sumSprintPro
         '
         Me.lblSensorThreeValue.AutoSize = True
         Me.lblSensorThreeValue.Identifier = ""
-        Me.lblSensorThreeValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorThreeValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorThreeValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorThreeValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorThreeValue.Location = New System.Drawing.Point(206, 205)
         Me.lblSensorThreeValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorThreeValue.Name = "lblSensorThreeValue"
@@ -348,8 +348,8 @@ Partial Class sumSprintPro
         '
         Me.lblSensorFourValue.AutoSize = True
         Me.lblSensorFourValue.Identifier = ""
-        Me.lblSensorFourValue.LicenseAction = Crowcon.Controls.LicenseManager.LicenseAction.None
-        Me.lblSensorFourValue.LicenseType = Crowcon.Controls.LicenseManager.LicenseType.None
+        Me.lblSensorFourValue.LicenseAction = Renriren.Controls.LicenseManager.LicenseAction.None
+        Me.lblSensorFourValue.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorFourValue.Location = New System.Drawing.Point(206, 237)
         Me.lblSensorFourValue.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblSensorFourValue.Name = "lblSensorFourValue"
@@ -377,22 +377,22 @@ Partial Class sumSprintPro
 
     End Sub
 
-    Friend WithEvents tlpValues As Crowcon.Controls.TableLayoutPanel
-    Friend WithEvents lblSensorFour As Crowcon.Controls.Label
-    Friend WithEvents lblSensorThree As Crowcon.Controls.Label
-    Friend WithEvents lblType As Crowcon.Controls.Label
-    Friend WithEvents lblSerial As Crowcon.Controls.Label
-    Friend WithEvents lblVersion As Crowcon.Controls.Label
-    Friend WithEvents lblCalDue As Crowcon.Controls.Label
-    Friend WithEvents lblSensorOne As Crowcon.Controls.Label
-    Friend WithEvents lblSensorTwo As Crowcon.Controls.Label
-    Friend WithEvents lblSerialValue As Crowcon.Controls.Label
-    Friend WithEvents lblVersionValue As Crowcon.Controls.Label
-    Friend WithEvents lblCalDueValue As Crowcon.Controls.Label
-    Friend WithEvents lblSensorOneValue As Crowcon.Controls.Label
-    Friend WithEvents lblSensorTwoValue As Crowcon.Controls.Label
-    Friend WithEvents lblSensorThreeValue As Crowcon.Controls.Label
-    Friend WithEvents lblSensorFourValue As Crowcon.Controls.Label
-    Friend WithEvents imgSprint As Crowcon.Controls.PictureBox
-    Friend WithEvents tlpInfo As Crowcon.Controls.TableLayoutPanel
+    Friend WithEvents tlpValues As Renriren.Controls.TableLayoutPanel
+    Friend WithEvents lblSensorFour As Renriren.Controls.Label
+    Friend WithEvents lblSensorThree As Renriren.Controls.Label
+    Friend WithEvents lblType As Renriren.Controls.Label
+    Friend WithEvents lblSerial As Renriren.Controls.Label
+    Friend WithEvents lblVersion As Renriren.Controls.Label
+    Friend WithEvents lblCalDue As Renriren.Controls.Label
+    Friend WithEvents lblSensorOne As Renriren.Controls.Label
+    Friend WithEvents lblSensorTwo As Renriren.Controls.Label
+    Friend WithEvents lblSerialValue As Renriren.Controls.Label
+    Friend WithEvents lblVersionValue As Renriren.Controls.Label
+    Friend WithEvents lblCalDueValue As Renriren.Controls.Label
+    Friend WithEvents lblSensorOneValue As Renriren.Controls.Label
+    Friend WithEvents lblSensorTwoValue As Renriren.Controls.Label
+    Friend WithEvents lblSensorThreeValue As Renriren.Controls.Label
+    Friend WithEvents lblSensorFourValue As Renriren.Controls.Label
+    Friend WithEvents imgSprint As Renriren.Controls.PictureBox
+    Friend WithEvents tlpInfo As Renriren.Controls.TableLayoutPanel
 End Class

@@ -42,6 +42,18 @@ Namespace My
 
         End Sub
 
+        'Start-up: attach the handlers, and ask for the region until one is saved
+        Private Sub MyApplication_Startup(sender As Object, e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            SubscribeToEvents()
+            If String.IsNullOrEmpty(AppGlobals.AppSettings.SelectTerritory) Then
+                Using dlg As New Global.SprintPro.dlgStartup
+                    dlg.ShowDialog()
+                End Using
+                ' A confirmed Cancel leaves no region saved; its Application.Exit alone does not stop the start.
+                e.Cancel = String.IsNullOrEmpty(AppGlobals.AppSettings.SelectTerritory)
+            End If
+        End Sub
+
         Private Sub SubscribeToEvents()
             ' Repeated calls return here, so each event keeps a single handler.
             If EventsSubscribed Then
