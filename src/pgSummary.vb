@@ -20,6 +20,7 @@ Public Class pgSummary
             End If
             ActiveSummary.Dock = DockStyle.Fill
             Controls.Add(ActiveSummary)
+            InitStrings()
             First = False
         End If
 

@@ -3,6 +3,13 @@
 ' count any later change as a change (IsChanged, Changed), which marks their section changed.
 Namespace Renriren.Controls
 
+    ''' <summary>A control whose text is the string of its Identifier, between Prefix and Suffix.</summary>
+    Public Interface ITranslatable
+        Property Identifier As String
+        Property Prefix As String
+        Property Suffix As String
+    End Interface
+
     Public Interface ITracked
         Property IsChanged As Boolean
         Event Changed As EventHandler
@@ -10,10 +17,10 @@ Namespace Renriren.Controls
 
     Public Class Label
         Inherits System.Windows.Forms.Label
-        Implements ILicensed
-        Public Property Identifier As String
-        Public Property Prefix As String
-        Public Property Suffix As String
+        Implements ILicensed, ITranslatable
+        Public Property Identifier As String Implements ITranslatable.Identifier
+        Public Property Prefix As String Implements ITranslatable.Prefix
+        Public Property Suffix As String Implements ITranslatable.Suffix
         Public Property OverrideColor As Boolean
         Public Property LicenseType As LicenseManager.LicenseType Implements ILicensed.LicenseType
         Public Property LicenseAction As LicenseManager.LicenseAction Implements ILicensed.LicenseAction
@@ -23,10 +30,10 @@ Namespace Renriren.Controls
     ''' whether the dialog closes.</summary>
     Public Class Button
         Inherits System.Windows.Forms.Button
-        Implements ILicensed, IButtonControl
-        Public Property Identifier As String
-        Public Property Prefix As String
-        Public Property Suffix As String
+        Implements ILicensed, ITranslatable, IButtonControl
+        Public Property Identifier As String Implements ITranslatable.Identifier
+        Public Property Prefix As String Implements ITranslatable.Prefix
+        Public Property Suffix As String Implements ITranslatable.Suffix
         Public Property AutosizeWidthOnText As Boolean
         Public Property Flash As Boolean
         Public Property MenuStyle As Boolean
@@ -48,11 +55,11 @@ Namespace Renriren.Controls
 
     Public Class CheckBox
         Inherits System.Windows.Forms.CheckBox
-        Implements ILicensed, ITracked
+        Implements ILicensed, ITranslatable, ITracked
         Private initialised As Boolean
-        Public Property Identifier As String
-        Public Property Prefix As String
-        Public Property Suffix As String
+        Public Property Identifier As String Implements ITranslatable.Identifier
+        Public Property Prefix As String Implements ITranslatable.Prefix
+        Public Property Suffix As String Implements ITranslatable.Suffix
         Public Property PartnerLabel As Control
         Public Property WordWrap As Boolean
         Public Property IsChanged As Boolean Implements ITracked.IsChanged
@@ -193,7 +200,10 @@ Namespace Renriren.Controls
 
         Protected Overrides Sub UpdateEditText()
             MyBase.UpdateEditText()
-            If Not String.IsNullOrEmpty(UnitString) Then Text &= " " & UnitString
+            If String.IsNullOrEmpty(UnitString) Then Return
+            ' Marked as the control's own change, so the unit is not read back as typed text.
+            ChangingText = True
+            Text &= " " & UnitString
         End Sub
     End Class
 

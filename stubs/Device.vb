@@ -213,7 +213,8 @@ Namespace Renriren.Device
     ''' <summary>Reads the stand-in's data files, which lie beside this assembly.</summary>
     Public Module DataFile
         Public Function Lines(name As String) As IEnumerable(Of String)
-            Dim path = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(DataFile).Assembly.Location), name)
+            ' CodeBase, not Location: a test runner may run a shadow copy of this assembly.
+            Dim path = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(DataFile).Assembly.CodeBase).LocalPath), name)
             Return File.ReadAllLines(path).Where(Function(l) l.Trim() <> "" AndAlso Not l.StartsWith("#"))
         End Function
 

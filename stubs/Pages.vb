@@ -16,7 +16,19 @@ Namespace Renriren.Controls
         Public Overridable Sub Init()
         End Sub
 
+        ''' <summary>Sets the text of each control held that has an Identifier.</summary>
         Public Overridable Sub InitStrings()
+            Translate(Me)
+        End Sub
+
+        Private Shared Sub Translate(container As Control)
+            For Each ctl As Control In container.Controls
+                Dim text = TryCast(ctl, ITranslatable)
+                If text IsNot Nothing AndAlso Not String.IsNullOrEmpty(text.Identifier) Then
+                    ctl.Text = text.Prefix & LoadStr(text.Identifier) & text.Suffix
+                End If
+                Translate(ctl)
+            Next
         End Sub
     End Class
 
@@ -26,7 +38,6 @@ Namespace Renriren.Controls
         Implements ILicensed
         Private ReadOnly lblHeader As New System.Windows.Forms.Label With {.Dock = DockStyle.Left, .Width = 150, .Padding = New Padding(10)}
         Private ReadOnly tracked As New HashSet(Of ITracked)
-        Public Property Identifier As String
         Public Property Prefix As String
         Public Property Suffix As String
         Public Property SectionID As Integer
@@ -40,6 +51,17 @@ Namespace Renriren.Controls
         Public Sub New()
             Controls.Add(lblHeader)
         End Sub
+
+        ''' <summary>Names the section; its string is the header.</summary>
+        Public Property Identifier As String
+            Get
+                Return lblHeader.Tag
+            End Get
+            Set(value As String)
+                lblHeader.Tag = value
+                lblHeader.Text = LoadStr(value)
+            End Set
+        End Property
 
         Public Property HeaderWidth As Integer
             Get
@@ -55,6 +77,7 @@ Namespace Renriren.Controls
         End Sub
 
         Public Overrides Sub InitStrings()
+            MyBase.InitStrings()
             lblHeader.Text = LoadStr(Identifier)
         End Sub
 
@@ -150,6 +173,7 @@ Namespace Renriren.Controls
         End Sub
 
         Public Overrides Sub InitStrings()
+            MyBase.InitStrings()
             btnWrite.Text = LoadStr("Write")
             btnLoad.Text = LoadStr("Load")
             btnSaveCopy.Text = LoadStr("SaveCopy")
