@@ -9,7 +9,7 @@ Namespace Renriren.Controls
         Private ReadOnly pnlTitle As New System.Windows.Forms.Panel With {.Dock = DockStyle.Top, .Height = 28}
         Private ReadOnly imgTitle As New System.Windows.Forms.PictureBox With {.Dock = DockStyle.Left, .Width = 28, .SizeMode = PictureBoxSizeMode.CenterImage}
         Private ReadOnly lblTitle As New System.Windows.Forms.Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleLeft}
-        Protected ReadOnly btnClose As New System.Windows.Forms.Button With {.Name = "btnClose", .Dock = DockStyle.Right, .Width = 28, .Text = "X", .FlatStyle = FlatStyle.Flat}
+        Protected ReadOnly btnClose As New System.Windows.Forms.Button With {.Name = "btnCloseBox", .Dock = DockStyle.Right, .Width = 28, .Text = "X", .FlatStyle = FlatStyle.Flat}
         Private pnlButtons As System.Windows.Forms.FlowLayoutPanel
         Public Property Identifier As String
 
