@@ -9,6 +9,7 @@ Imports System.Threading
 Public Module Ui
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private ReadOnly answerers As New List(Of Windows.Forms.Timer)
+    Private answerFailure As ExceptionDispatchInfo
     Private ReadOnly loopThread As Thread = StartLoop()
 
     Private Function StartLoop() As Thread
@@ -35,6 +36,8 @@ Public Module Ui
                      Catch ex As Exception
                          failure = ExceptionDispatchInfo.Capture(ex)
                      Finally
+                         If failure Is Nothing Then failure = answerFailure
+                         answerFailure = Nothing
                          answerers.ForEach(Sub(t) t.Dispose())
                          answerers.Clear()
                          For Each form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -43,7 +46,14 @@ Public Module Ui
                          done.Set()
                      End Try
                  End Sub)
-        Assert.True(done.Wait(TimeSpan.FromSeconds(60)), "the test body did not finish")
+        If Not done.Wait(TimeSpan.FromSeconds(60)) Then
+            ' Close what is left open, so a stuck dialog does not hold up the tests after this one.
+            For Each form In Application.OpenForms.Cast(Of Form)().ToList()
+                form.BeginInvoke(New Action(AddressOf form.Close))
+            Next
+            done.Wait(TimeSpan.FromSeconds(10))
+            Throw New TimeoutException("the test body did not finish")
+        End If
         failure?.Throw()
     End Sub
 
@@ -65,7 +75,12 @@ Public Module Ui
                                    Dim form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = typeName)
                                    If form Is Nothing Then Return
                                    timer.Stop()
-                                   answer(form)
+                                   Try
+                                       answer(form)
+                                   Catch ex As Exception
+                                       answerFailure = ExceptionDispatchInfo.Capture(ex)
+                                       form.Close()
+                                   End Try
                                End Sub
         timer.Start()
     End Sub
