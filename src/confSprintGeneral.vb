@@ -87,7 +87,7 @@ Public Class confSprintGeneral
 
         cmbFuelSelection.Items.Clear()
 
-        ' Ten fuel slots are read. Empty and unnamed slots are left out, and each item keeps its slot number
+        ' Ten fuel slots are read. Unnamed slots are left out, and each item keeps its slot number
         ' as its value.
         For loopc As Integer = 0 To 9
             Dim name As String = Sprint.SprintConfiguration.FuelData(loopc)?.Name
