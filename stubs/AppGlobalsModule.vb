@@ -168,7 +168,6 @@ Namespace Renriren.Controls
             None
             Normal
             Disable
-            Hide
         End Enum
 
         Public Enum CompanyType
@@ -190,7 +189,6 @@ Namespace Renriren.Controls
                 Dim licensed = TryCast(ctl, ILicensed)
                 If licensed IsNot Nothing AndAlso licensed.LicenseType <> LicenseType.None AndAlso licensed.LicenseType <> Type Then
                     If licensed.LicenseAction = LicenseAction.Disable Then ctl.Enabled = False
-                    If licensed.LicenseAction = LicenseAction.Hide Then ctl.Visible = False
                 End If
                 Apply(ctl)
             Next

@@ -20,8 +20,6 @@ Namespace Renriren.Device
         CO
         CO2
         NO
-        NO2
-        SO2
     End Enum
 
     Public Enum FeatureType

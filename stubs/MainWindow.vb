@@ -7,12 +7,11 @@ Namespace Renriren.Controls
     Public Class Menubar
         Inherits MenuStrip
         Public ReadOnly mnuScanForDevices As New ToolStripMenuItem(LoadStr("ScanForDevices"))
-        Public ReadOnly mnuExit As New ToolStripMenuItem(LoadStr("Exit"))
         Public ReadOnly mnuSetups As New ToolStripMenuItem(LoadStr("Setups"))
         Public ReadOnly mnuSettings As New ToolStripMenuItem(LoadStr("Settings"))
 
         Public Sub New()
-            Items.Add(New ToolStripMenuItem(LoadStr("File"), Nothing, mnuScanForDevices, mnuExit))
+            Items.Add(New ToolStripMenuItem(LoadStr("File"), Nothing, mnuScanForDevices))
             Items.Add(mnuSetups)
             Items.Add(New ToolStripMenuItem(LoadStr("Tools"), Nothing, mnuSettings))
         End Sub
@@ -113,7 +112,6 @@ Namespace Renriren.Controls
             MainMenuStrip = mnuMain
             AddHandler btnDevices.Click, Sub() ShowDevices()
             AddHandler mnuMain.mnuScanForDevices.Click, Sub() ShowDevices()
-            AddHandler mnuMain.mnuExit.Click, Sub() Close()
             AddHandler mnuMain.mnuSettings.Click, Sub()
                                                       Using dlg = GetSettingsDialog()
                                                           dlg.ShowDialog(Me)
