@@ -155,6 +155,8 @@ Public Class ConfigurationTests
                    Dim proItems = Fuels(OpenConfiguration(main, found(2)))
                    Assert.Equal(Enumerable.Range(101, 11), proItems.Select(Function(i) CType(i.Tag, FuelData).ID))
                    Assert.Equal({101, 103}, proItems.Where(Function(i) i.Selected).Select(Function(i) CType(i.Tag, FuelData).ID))
+                   proItems.Take(10).ToList().ForEach(Sub(i) i.Selected = True)
+                   Assert.False(proItems(10).Enabled)
                End Sub)
     End Sub
 
