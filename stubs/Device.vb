@@ -210,10 +210,18 @@ Namespace Renriren.Device
 
     ''' <summary>Reads the stand-in's data files, which lie beside this assembly.</summary>
     Public Module DataFile
+        Private ReadOnly cache As New Dictionary(Of String, String())
+
+        ''' <summary>The file's data lines, read once.</summary>
         Public Function Lines(name As String) As IEnumerable(Of String)
-            ' CodeBase, not Location: a test runner may run a shadow copy of this assembly.
-            Dim path = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(DataFile).Assembly.CodeBase).LocalPath), name)
-            Return File.ReadAllLines(path).Where(Function(l) l.Trim() <> "" AndAlso Not l.StartsWith("#"))
+            SyncLock cache
+                If Not cache.ContainsKey(name) Then
+                    ' CodeBase, not Location: a test runner may run a shadow copy of this assembly.
+                    Dim path = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(DataFile).Assembly.CodeBase).LocalPath), name)
+                    cache(name) = File.ReadAllLines(path).Where(Function(l) l.Trim() <> "" AndAlso Not l.StartsWith("#")).ToArray()
+                End If
+                Return cache(name)
+            End SyncLock
         End Function
 
         ''' <summary>key=value lines, one block per "[name]" heading.</summary>
