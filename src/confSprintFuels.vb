@@ -30,6 +30,10 @@ Public Class confSprintFuels
 	End Property
 
 	Public Overrides Sub Init()
+		' The items of an earlier Init are disposed, not only removed.
+		For Each item In flpFuels.Controls.Cast(Of Control)().ToList()
+			item.Dispose()
+		Next
 		flpFuels.Controls.Clear()
 		Fuels = SprintDB.GetFuelList(Me.Sprint.RegionCode)
 

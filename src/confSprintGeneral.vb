@@ -31,7 +31,9 @@ Public Class confSprintGeneral
 
         Dim config As Renriren.Device.Sprint.ConfigurationData = Sprint.SprintConfiguration
 
-        cmbFuelSelection.InitValue(config.FuelSelection, 0)
+        ' The fuel combo is selected by slot number, since empty slots are left out of its list.
+        cmbFuelSelection.SelectedTag = CInt(config.FuelSelection)
+        cmbFuelSelection.InitValue(cmbFuelSelection.SelectedIndex, 0)
         cmbBacklight.InitValue(config.BacklightLevel, 0)
         nudTimeout.InitValue(config.AutoOffTimeout, 0)
         cmbEfficiency.InitValue(config.Efficiency, 0)
@@ -116,12 +118,13 @@ Public Class confSprintGeneral
 
     ''' <summary>
     ''' Combos are stored by list position, not by the value given to AddItem, so item order in
-    ''' InitStrings must match the device codes. For example, "Enabled, 300ppm" is saved as 1.
+    ''' InitStrings must match the device codes. For example, "Enabled, 300ppm" is saved as 1. The
+    ''' fuel selection alone is stored by its item's slot number (-1 when none is selected).
     ''' </summary>
     Public Overrides Sub ToDataStructure()
         Dim config As Renriren.Device.Sprint.ConfigurationData = Sprint.SprintConfiguration
 
-        config.FuelSelection = Convert.ToInt16(cmbFuelSelection.SelectedIndex)
+        config.FuelSelection = Convert.ToInt16(If(cmbFuelSelection.SelectedTag, -1))
         config.BacklightLevel = Convert.ToInt16(cmbBacklight.SelectedIndex)
         ' The spinner tops out at 300, which fits in Int16.
         config.AutoOffTimeout = Convert.ToInt16(nudTimeout.Value)

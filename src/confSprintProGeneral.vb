@@ -34,7 +34,9 @@ Public Class confSprintProGeneral
 
         With SproDevice.SproConfiguration
 
-            cmbFuelSelection.InitValue(.FuelSelection, 0)
+            ' The fuel combo is selected by slot number, since empty slots are left out of its list.
+            cmbFuelSelection.SelectedTag = CInt(.FuelSelection)
+            cmbFuelSelection.InitValue(cmbFuelSelection.SelectedIndex, 0)
             cmbBacklight.InitValue(.BacklightLevel, 0)
             nudTimeout.InitValue(.AutoOffTimeout, 0)
             cmbEfficiency.InitValue(.Efficiency, 0)
@@ -179,14 +181,15 @@ Public Class confSprintProGeneral
     End Sub
 
     ''' <summary>
-    ''' Every combo is stored by SelectedIndex, so each item list must stay in the order of the
+    ''' The fuel selection is stored by its item's slot number (-1 when none is selected). Every
+    ''' other combo is stored by SelectedIndex, so each item list must stay in the order of the
     ''' device's value encoding. Hidden alarm combos sit at index -1, which is written back as -1
     ''' and keeps them hidden on the next load.
     ''' </summary>
     Public Overrides Sub ToDataStructure()
         With SproDevice.SproConfiguration
 
-            .FuelSelection = Convert.ToInt16(cmbFuelSelection.SelectedIndex)
+            .FuelSelection = Convert.ToInt16(If(cmbFuelSelection.SelectedTag, -1))
             .BacklightLevel = Convert.ToInt16(cmbBacklight.SelectedIndex)
             .AutoOffTimeout = Convert.ToInt16(nudTimeout.Value)
             .Efficiency = Convert.ToInt16(cmbEfficiency.SelectedIndex)

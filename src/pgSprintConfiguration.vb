@@ -45,6 +45,8 @@ Public Class pgSprintConfiguration
     End Sub
 
     Private Sub bgwInit_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwInit.RunWorkerCompleted
+        ' A failed read fills nothing and leaves the page disabled.
+        If e.Error IsNot Nothing OrElse Not CBool(e.Result) Then Return
         ' Fuels is initialised even when hidden.
         SuspendDrawing(Nothing)
         TryInit(General)
@@ -88,6 +90,7 @@ Public Class pgSprintConfiguration
         ' ShowDialog returns only when the dialog closes; the configuration is then re-read from
         ' its source.
         Progress.ShowDialog()
+        Progress.Dispose()
         If bgwInit.IsBusy <> True Then
             bgwInit.RunWorkerAsync()
         End If
@@ -113,6 +116,8 @@ Public Class pgSprintConfiguration
     End Sub
 
     Private Sub bgwWrite_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwWrite.RunWorkerCompleted
-        Progress.SetResult(If(CBool(e.Result), "Completed", "Failed"), CBool(e.Result))
+        ' A write or verification that threw has no result, and counts as failed.
+        Dim ok As Boolean = e.Error Is Nothing AndAlso CBool(e.Result)
+        Progress.SetResult(If(ok, "Completed", "Failed"), ok)
     End Sub
 End Class

@@ -38,6 +38,8 @@ Partial Public Class pgSprintProConfiguration
     End Sub
 
     Private Sub bgwInit_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        ' A failed read fills nothing and leaves the page disabled.
+        If e.Error IsNot Nothing OrElse Not Convert.ToBoolean(e.Result) Then Return
         SuspendDrawing()
         TryInit(General)
         TryInit(Splash)
@@ -80,6 +82,7 @@ Partial Public Class pgSprintProConfiguration
         ' ShowDialog blocks here until the dialog closes while bgwWrite runs and reports into it,
         ' so Progress must exist before the worker starts.
         Progress.ShowDialog()
+        Progress.Dispose()
 
         ' Re-read the configuration so the page shows what the unit now holds. This is skipped if
         ' a read is still running.
@@ -101,6 +104,8 @@ Partial Public Class pgSprintProConfiguration
     End Sub
 
     Private Sub bgwWrite_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        Progress.SetResult(If(Convert.ToBoolean(e.Result), "Completed", "Failed"), Convert.ToBoolean(e.Result))
+        ' A write or save that threw has no result, and counts as failed.
+        Dim ok As Boolean = e.Error Is Nothing AndAlso Convert.ToBoolean(e.Result)
+        Progress.SetResult(If(ok, "Completed", "Failed"), ok)
     End Sub
 End Class

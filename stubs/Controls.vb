@@ -83,12 +83,11 @@ Namespace Renriren.Controls
         End Sub
     End Class
 
-    ''' <summary>Items carry a value (AddItem), but InitValue and readers use the list position.</summary>
+    ''' <summary>Items carry a value (AddItem), read and chosen through SelectedTag; InitValue uses the list position.</summary>
     Public Class ComboBox
         Inherits System.Windows.Forms.ComboBox
         Implements ILicensed, ITracked
         Private initialised As Boolean
-        Public Property SelectedTag As Object
         Public Property TextInputIsAllowed As Boolean
         Public Property IsChanged As Boolean Implements ITracked.IsChanged
         Public Event Changed As EventHandler Implements ITracked.Changed
@@ -107,6 +106,16 @@ Namespace Renriren.Controls
         Public Sub AddItem(text As String, value As Object)
             Items.Add(New Item With {.Text = text, .Value = value})
         End Sub
+
+        ''' <summary>The selected item's value (Nothing when none); setting it selects the first item with that value, or none.</summary>
+        Public Property SelectedTag As Object
+            Get
+                Return TryCast(SelectedItem, Item)?.Value
+            End Get
+            Set(value As Object)
+                SelectedIndex = Items.Cast(Of Object)().ToList().FindIndex(Function(i) TypeOf i Is Item AndAlso Equals(CType(i, Item).Value, value))
+            End Set
+        End Property
 
         ''' <summary>Selects position index (-1 for none); a position past the list takes defaultIndex.</summary>
         Public Sub InitValue(index As Integer, defaultIndex As Integer)

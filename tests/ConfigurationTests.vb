@@ -130,6 +130,61 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub FuelSelectionIsShownAndWrittenBySlotWhenALowerSlotIsEmpty()
+        Ui.Run(Sub()
+                   Dim main = InstrumentTests.ShowMain()
+                   Dim found = main.ScanForDevices()
+                   Dim changed = {found(0), found(2)}
+                   Dim saved = changed.Select(Function(d) New Dictionary(Of String, String)(d.Memory)).ToList()
+                   found(0).Memory("Fuel0") = "0"
+                   found(2).Memory("Fuel0") = "0"
+                   found(2).Memory("FuelSelection") = "1"
+                   Try
+                       ' A Sprint Pro whose one fuel, Butane, is in slot 1 keeps slot 1 when another value is written.
+                       Dim pro = OpenConfiguration(main, found(2))
+                       Assert.Equal("Butane", Find(Of ComboBox)(pro, "cmbFuelSelection").Text)
+                       Find(Of CheckBox)(pro, "chkClick").Checked = True
+                       Assert.Equal("Completed", Write(main, "2468"))
+                       Assert.Equal("1", found(2).Memory("FuelSelection"))
+
+                       ' A Sprint holding slot 1 (Propane) lists Propane, Butane: choosing Butane stores slot 2.
+                       Dim sprint = OpenConfiguration(main, found(0))
+                       Dim fuel = Find(Of ComboBox)(sprint, "cmbFuelSelection")
+                       Assert.Equal("Propane", fuel.Text)
+                       fuel.SelectedIndex = 1
+                       Assert.Equal("Completed", Write(main, Nothing))
+                       Assert.Equal("2", found(0).Memory("FuelSelection"))
+                   Finally
+                       For i = 0 To 1
+                           For Each pair In saved(i)
+                               changed(i).Memory(pair.Key) = pair.Value
+                           Next
+                       Next
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AReadThatFailsLeavesThePageDisabled()
+        Ui.Run(Sub()
+                   Dim main = InstrumentTests.ShowMain()
+                   Dim sprint = main.ScanForDevices()(0)
+                   ' A unit that does not answer for one value: the read throws, and nothing is shown as read.
+                   Dim lineTwo = sprint.Memory("HeaderTwo")
+                   sprint.Memory.Remove("HeaderTwo")
+                   Try
+                       main.SelectDevice(sprint)
+                       main.pnlSideBar.btnConfiguration.PerformClick()
+                       Dim settled = Date.Now.AddSeconds(1)
+                       WaitFor(Function() Date.Now > settled)
+                       Assert.False(CType(main.CurrentPage, pgConfiguration).ActiveConfigPage.Enabled)
+                   Finally
+                       sprint.Memory("HeaderTwo") = lineTwo
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FuelsOfTheRegionStartTickedFromTheSlotsStopAtTenAndArePackedInListOrder()
         Ui.Run(Sub()
                    Dim main = InstrumentTests.ShowMain()
