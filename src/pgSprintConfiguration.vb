@@ -11,9 +11,9 @@ Public Class pgSprintConfiguration
         ' Stays disabled until the background read completes and the sections are filled.
         Enabled = False
         MyBase.Init()
-        General.SectionID = CType(Sprint.ConfigurationData.SectionID.General, Integer)
-        Splash.SectionID = CType(Sprint.ConfigurationData.SectionID.SplashScreen, Integer)
-        Fuels.SectionID = CType(Sprint.ConfigurationData.SectionID.FuelsPage, Integer)
+        General.SectionID = Sprint.ConfigurationData.SectionID.General
+        Splash.SectionID = Sprint.ConfigurationData.SectionID.SplashScreen
+        Fuels.SectionID = Sprint.ConfigurationData.SectionID.FuelsPage
 
         ' Licensing. Fuels are not supported for base S3 (NOT Ex) So have to have the correct type AND not virtual.
         ' Can't support fuels without the ability to view them at the sensor end screen.
@@ -60,7 +60,7 @@ Public Class pgSprintConfiguration
     Public Overrides Function WriteToActive() As Boolean
         ' An empty supervisor password skips the prompt; cancelling it returns before anything is
         ' collected or written.
-        If (CType(Device, Sprint)).SupervisorPassword <> "" Then
+        If CType(Device, Sprint).SupervisorPassword <> "" Then
             Using dlg = New dlgPassword(CType(Device, Sprint))
                 If dlg.ShowDialog <> DialogResult.OK Then
                     Return False
