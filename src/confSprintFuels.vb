@@ -51,9 +51,9 @@ Public Class confSprintFuels
 
 	Private Function SprintContainsFuel(fuel As FuelData) As Boolean
 		For idx As Integer = 0 To 9
-			Dim sproFuel As FuelData = Sprint.SprintConfiguration.FuelData(idx)
+			Dim sprintFuel As FuelData = Sprint.SprintConfiguration.FuelData(idx)
 			' Empty slots are Nothing and are skipped before their ID is read.
-			If sproFuel IsNot Nothing AndAlso fuel.ID = sproFuel.ID Then Return True
+			If sprintFuel IsNot Nothing AndAlso fuel.ID = sprintFuel.ID Then Return True
 		Next
 
 		Return False

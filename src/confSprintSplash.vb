@@ -14,9 +14,9 @@ Public Class confSprintSplash
     Public Overrides Sub Init()
         MyBase.Init()
         InitStrings()
-        Dim dd = CType(Device.Configuration, Sprint.ConfigurationData)
-        txtLineOne.InitValue(dd.HeaderOne, Nothing)
-        txtLineTwo.InitValue(dd.HeaderTwo, Nothing)
+        Dim config = CType(Device.Configuration, Sprint.ConfigurationData)
+        txtLineOne.InitValue(config.HeaderOne, Nothing)
+        txtLineTwo.InitValue(config.HeaderTwo, Nothing)
 
     End Sub
 
@@ -24,15 +24,15 @@ Public Class confSprintSplash
     ''' Copies both lines into the shared configuration object.
     ''' </summary>
     Public Overrides Sub ToDataStructure()
-        Dim dd = CType(Device.Configuration, Sprint.ConfigurationData)
-        dd.HeaderOne = txtLineOne.Text
-        dd.HeaderTwo = txtLineTwo.Text
+        Dim config = CType(Device.Configuration, Sprint.ConfigurationData)
+        config.HeaderOne = txtLineOne.Text
+        config.HeaderTwo = txtLineTwo.Text
     End Sub
 
 
     Public Overrides Sub LoadConfig(ByVal dev As Renriren.Device.Device)
-        Dim dd = CType(dev.Configuration, Sprint.ConfigurationData)
-        txtLineOne.Text = dd.HeaderOne
-        txtLineTwo.Text = dd.HeaderTwo
+        Dim config = CType(dev.Configuration, Sprint.ConfigurationData)
+        txtLineOne.Text = config.HeaderOne
+        txtLineTwo.Text = config.HeaderTwo
     End Sub
 End Class

@@ -18,18 +18,18 @@ Public Class dlgStartup
         Close()
     End Sub
     Public Sub btnCancel_Click(sender As Object, e As EventArgs)
-        Button_CLose()
+        Button_Close()
     End Sub
     ''' <summary>
     ''' Title-bar close and Cancel share one confirmation; only Yes exits.
     ''' </summary>
     Public Overrides Sub btnClose_Click(sender As Object, e As EventArgs)
-        Button_CLose()
+        Button_Close()
     End Sub
     ''' <summary>
     ''' this sub used to close application if user select cancel 
     ''' </summary>
-    Private Sub Button_CLose()
+    Private Sub Button_Close()
         If (RenrirenMessageBox(LoadStr("Do you Want to Cancel Region Selection..?"), "Default", MessageBoxButtons.YesNo, Nothing, False, "") = vbYes) Then
             Application.Exit()
         End If

@@ -23,7 +23,7 @@ Public Class pgHome
 
         AppLicenseManager.DecodeKey(AppSettings.LicenseKey)
 
-        Initstrings()
+        InitStrings()
     End Sub
 
     Public Overrides Sub InitStrings()

@@ -136,7 +136,7 @@ Partial Class sumSprintPro
         Me.lblSensorFour.LicenseType = Renriren.Controls.LicenseManager.LicenseType.None
         Me.lblSensorFour.Location = New System.Drawing.Point(36, 205)
         Me.lblSensorFour.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.lblSensorFour.Name = "lblSensorThree"
+        Me.lblSensorFour.Name = "lblSensorFour"
         Me.lblSensorFour.OverrideColor = True
         Me.lblSensorFour.Prefix = Nothing
         Me.lblSensorFour.Size = New System.Drawing.Size(162, 32)
